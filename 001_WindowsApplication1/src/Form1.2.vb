@@ -5,10 +5,9 @@ Partial Public Class Form1
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
 
-    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         On Error Resume Next
-        ' Disposing the current image releases the lock Image.FromFile holds on tem.jpg, so the
-        ' delete below can remove the old preview.
+        ' Disposing the current image frees it before the old preview file is deleted.
         PictureBox2.Image.Dispose()
         IO.File.Delete(sys_path & "Angel_tem\tem.jpg")
 
@@ -98,8 +97,21 @@ Partial Public Class Form1
         ' Passing True makes Shell wait for the converter to exit, so tem.jpg exists before the
         ' next line loads it.
         Shell(sys_path & "Angel_tem\d3dref91.dll -ft jpg -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\tem.dds", AppWinStyle.Hide, True)
-        PictureBox2.Image = Image.FromFile(sys_path & "Angel_tem\tem.jpg")
+        PictureBox2.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(sys_path & "Angel_tem\tem.jpg")))
 
 
+    End Sub
+
+    ''' <summary>
+    ''' A 3D row lists its sub-textures, 0 to the slot's byte 16, in ComboBox7.
+    ''' </summary>
+    Private Sub ListBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox2.SelectedIndexChanged
+        If ComboBox8.Text = "3D贴图" And ListBox2.SelectedIndex >= 0 Then
+            File_read(tietu_n(ListBox2.SelectedIndex), 16, tietu_path)
+            ComboBox7.Items.Clear()
+            For k As Integer = 0 To hex_j(16)
+                ComboBox7.Items.Add(k)
+            Next
+        End If
     End Sub
 End Class

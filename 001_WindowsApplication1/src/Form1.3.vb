@@ -291,7 +291,7 @@ Partial Public Class Form1
     ''' LINKDATA_BNS.IDX, drives two external tools under app_path by posting keystrokes and close
     ''' messages, then copies their 0.ORCem and 0.ORCM output to the chosen path.
     ''' </summary>
-    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
         ' Every failing statement is skipped, and execution goes on with whatever hex_j and the
         ' shared fields already hold.
         On Error Resume Next

@@ -45,7 +45,7 @@ Partial Public Class Form1
     ''' answers it with posted key-down messages, closes its completion window, then writes the
     ''' converted bytes into the archive at the slot chosen in ListBox2.
     ''' </summary>
-    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button20.Click
         ' With On Error Resume Next, any failing step, such as a missing companion .ORCM file, is
         ' skipped and the remaining steps still run.
         On Error Resume Next
@@ -116,7 +116,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Plays the open or close sound to match the new check state, after starting Timer1.
     ''' </summary>
-    Private Sub CheckBox13_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox13_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox13.CheckedChanged
         Timer1.Enabled = True
         Dim x As New System.Media.SoundPlayer()
         If CheckBox13.Checked = True Then
@@ -130,7 +130,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBox14_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox14_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox14.CheckedChanged
         Timer1.Enabled = True
         Dim x As New System.Media.SoundPlayer()
         If CheckBox14.Checked = True Then
@@ -168,7 +168,7 @@ Partial Public Class Form1
     ''' Draws the row headers of the hex grid itself; e.Handled = True stops the default drawing, so
     ''' whatever value a header cell holds, it shows RowIndex+1 in hex (row 15 shows "10").
     ''' </summary>
-    Private Sub DataGridView1_CellPainting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs)
+    Private Sub DataGridView1_CellPainting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles DataGridView1.CellPainting
 
         '首先判断列序号小于0行序号大于等于0的单元格，也就是行标题的所有单元格
         If e.ColumnIndex < 0 And e.RowIndex >= 0 Then
@@ -192,7 +192,7 @@ Partial Public Class Form1
     ''' whose entries are 32 bytes apart, one giving the motion's size and the other its start, then
     ''' the motion bytes are read from tietu_path and page 0 is shown.
     ''' </summary>
-    Private Sub ListBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox3.SelectedIndexChanged
 
         File_read(NOC("29A9") + ListBox3.SelectedIndex * 32, 3, moder_path)   '读动作地址
         Dim anysize As Integer
@@ -228,7 +228,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DataGridView1_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs)
+    Private Sub DataGridView1_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         ' Setting the flag here tells a user edit apart from the code's own cell fills, which also
         ' change cell values but leave the flag False.
         change_start = True
@@ -251,20 +251,20 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripButton1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
 
         ToolStripTextBox1.Text = 0
 
     End Sub
 
-    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         ' Moves back one page but never below page 0.
         If ToolStripTextBox1.Text > 0 Then ToolStripTextBox1.Text = Val(ToolStripTextBox1.Text) - 1
 
     End Sub
 
 
-    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
 
         ' Jumps to the last page by taking the label text from its third character, so "/ 3" gives
         ' "3".
@@ -273,7 +273,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         ' Moves forward one page while the current page is below the last page number shown in the
         ' label.
         If ToolStripTextBox1.Text < Val(Mid(ToolStripLabel1.Text, 3, Len(ToolStripLabel1.Text) - 2)) Then ToolStripTextBox1.Text = Val(ToolStripTextBox1.Text) + 1
@@ -294,7 +294,7 @@ Partial Public Class Form1
     ''' Redraws one page: u is the byte offset of its first cell, for example page 2 gives u =
     ''' 16000.
     ''' </summary>
-    Private Sub ToolStripTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripTextBox1.TextChanged
         Dim p As Integer
         Dim u As Integer
         u = Val(ToolStripTextBox1.Text) * 8000
@@ -316,7 +316,7 @@ Partial Public Class Form1
     ''' hex_xie and hex_j, because they are not always the same array (see the ReDim in
     ''' Button20_Click).
     ''' </summary>
-    Private Sub DataGridView1_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
         If change_start = True Then
             Dim num As Integer
             ' For example, row 3, column 5 on page 1 gives 3*16+5+8000 = 8053.
@@ -329,7 +329,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         ' Writes the edited bytes back into tietu_path at the start offset saved when the motion
         ' was selected, passing UBound(hex_xie) as the count argument.
         File_Write(mov_start, UBound(hex_xie), tietu_path)
@@ -339,7 +339,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
         SaveFileDialog1.Filter = "动作文件(*.act)|*.act"
         Dim dr As DialogResult
         dr = SaveFileDialog1.ShowDialog()
@@ -354,7 +354,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click
         OpenFileDialog1.Filter = "动作文件(*.act)|*.act"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -380,7 +380,7 @@ Partial Public Class Form1
     ''' The remaining buttons only put the chosen file's path into their text box; the filter limits
     ''' each dialog to motion, model or image files.
     ''' </summary>
-    Private Sub Button21_Click_5(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button21_Click_5(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
         OpenFileDialog1.Filter = "动作文件(*.act)|*.act"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -391,7 +391,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button22.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -402,7 +402,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         OpenFileDialog1.Filter = "模型(*.ORCem)|*.ORCem"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -413,7 +413,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button24.Click
         OpenFileDialog1.Filter = "模型(*.ORCM)|*.ORCM"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -424,7 +424,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button25.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -435,7 +435,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button26.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -446,7 +446,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button27.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -457,7 +457,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -468,7 +468,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""
         Dim dr As DialogResult
@@ -479,9 +479,6 @@ Partial Public Class Form1
         End If
     End Sub
 
-    ''' <summary>
-    ''' Button31 and Button32 are the only buttons here whose handlers carry a Handles clause.
-    ''' </summary>
     Private Sub Button31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button31.Click
         OpenFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         OpenFileDialog1.FileName = ""

@@ -9,7 +9,7 @@ Partial Public Class Form1
     ''' locator. The work passes through the shared buffers hex_j and hex_xie, so the order of the
     ''' File_read2, assignment and File_Write calls matters.
     ''' </summary>
-    Private Sub Button30_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button30_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button30.Click
         ' Any failing step is skipped and the build carries on. A missing image, a failed
         ' conversion or a bad combo index never stops the method, and the click sound still plays
         ' at the end.

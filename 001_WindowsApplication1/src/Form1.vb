@@ -3,6 +3,48 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Sets what every job reads: the editor sits in the game's folder, its sounds, tools,
+    ''' patch.dll and slots.txt beside it, and the archives under data\.
+    ''' </summary>
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        app_path = Application.StartupPath & "\"
+        sys_path = app_path
+        tietu_path = app_path & "data\LINKDATA_BNS.lnk"
+        moder_path = app_path & "data\LINKDATA_BNS.IDX"
+        tietu_path2 = app_path & "data\LINKDATA_JNS.lnk"
+        tietu_path3 = app_path & "data\LINKDATA_TNS.lnk"
+        tietu_n = Slot_table("tietu_n")
+        tietu_big = Slot_table("tietu_big")
+        moxing = Slot_table("moxing")
+        tietu_j_n = Slot_table("tietu_j_n")
+        tietu_j_n2 = Slot_table("tietu_j_n2")
+        tietu_j_n3 = Slot_table("tietu_j_n3")
+        tietu_j_n4 = Slot_table("tietu_j_n4")
+        tietu_j_n5 = Slot_table("tietu_j_n5")
+        tietu_j_n6 = Slot_table("tietu_j_n6")
+        tietu_j_n7 = Slot_table("tietu_j_n7")
+        tietu_j_n8 = Slot_table("tietu_j_n8")
+        tietu_j_n9 = Slot_table("tietu_j_n9")
+        tietu_j_n10 = Slot_table("tietu_j_n10")
+        Dim i As Integer
+        ' Motion k is IDX entry 333 + k, 32 bytes each from 0x29A0.
+        For i = 0 To (FileLen(moder_path) - NOC("29A0")) \ 32 - 1
+            ListBox3.Items.Add(i)
+            ComboBox9.Items.Add(i)
+        Next
+        For i = 0 To Math.Min(UBound(tietu_n), UBound(moxing))
+            ComboBox10.Items.Add(i)
+        Next
+        For i = 0 To Math.Min(UBound(tietu_j_n), Math.Min(UBound(tietu_j_n5), UBound(tietu_j_n6)))
+            ComboBox13.Items.Add(i)
+        Next
+        ' ComboBox16 picks the first of four tietu_j_n7 rows.
+        For i = 0 To UBound(tietu_j_n7) - 3
+            ComboBox16.Items.Add(i)
+        Next
+    End Sub
+
 
     ''' <summary>
     ''' Imports a picked image into a target file in steps that must run in order. The image is
@@ -12,7 +54,7 @@ Partial Public Class Form1
     ''' kind and the ListBox2 row. The buffers hex_j and hex_xie and the path op_path are not
     ''' declared here and are shared with File_read2, File_read and File_Write.
     ''' </summary>
-    Private Sub Button17_Click(sender As Object, e As EventArgs)
+    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
         ' Any runtime error, such as a failed copy, a missing DDS or a bad index, moves on to the
         ' next statement, so the steps after it still run and the click sound still plays whether
         ' or not the write happened.
