@@ -26,7 +26,7 @@ Public Module Runner
         watchdog.Start()
         For Each t In GetType(Runner).Assembly.GetTypes().OrderBy(Function(x) x.Name)
             For Each m In t.GetMethods().Where(Function(x) x.GetCustomAttributes(GetType(FactAttribute), False).Length > 0)
-                If args.Length > 0 AndAlso Not m.Name.Contains(args(0)) Then Continue For
+                If args.Length > 0 AndAlso Not (t.Name & "." & m.Name).Contains(args(0)) Then Continue For
                 current = t.Name & "." & m.Name
                 For Each f In Directory.GetFiles(Dir & "pristine") : File.Copy(f, Dir & "data/" & Path.GetFileName(f), True) : Next
                 Try
