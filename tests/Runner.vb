@@ -28,11 +28,12 @@ Public Module Runner
             For Each m In t.GetMethods().Where(Function(x) x.GetCustomAttributes(GetType(FactAttribute), False).Length > 0)
                 If args.Length > 0 AndAlso Not (t.Name & "." & m.Name).Contains(args(0)) Then Continue For
                 current = t.Name & "." & m.Name
+                Dim began = Now
                 For Each f In Directory.GetFiles(Dir & "pristine") : File.Copy(f, Dir & "data/" & Path.GetFileName(f), True) : Next
                 Try
                     m.Invoke(Nothing, Nothing)
                     passed += 1
-                    Console.WriteLine("PASS " & current)
+                    Console.WriteLine("PASS " & current & " (" & CInt((Now - began).TotalSeconds) & " s)")
                 Catch ex As TargetInvocationException
                     failed += 1
                     Console.WriteLine("FAIL " & current & ": " & ex.InnerException.ToString())
