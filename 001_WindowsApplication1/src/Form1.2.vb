@@ -97,7 +97,7 @@ Partial Public Class Form1
         ' Passing True makes Shell wait for the converter to exit, so tem.jpg exists before the
         ' next line loads it.
         Shell(sys_path & "Angel_tem\d3dref91.dll -ft jpg -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\tem.dds", AppWinStyle.Hide, True)
-        PictureBox2.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(sys_path & "Angel_tem\tem.jpg")))
+        PictureBox2.Image = New Bitmap(Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(sys_path & "Angel_tem\tem.jpg"))))
 
 
     End Sub
