@@ -296,6 +296,7 @@ Partial Class Form1
         'ToolStrip1
         '
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton1, Me.ToolStripButton2, Me.ToolStripButton3, Me.ToolStripButton4, Me.ToolStripTextBox1, Me.ToolStripLabel1, Me.ToolStripButton5, Me.ToolStripButton6, Me.ToolStripButton7})
+        Me.ToolStrip1.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.TabIndex = 0
         '
@@ -325,6 +326,7 @@ Partial Class Form1
         '
         'ToolStripTextBox1
         '
+        Me.ToolStripTextBox1.AutoSize = False
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(60, 25)
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         '
