@@ -53,7 +53,7 @@ Public Module Runner
         Do
             Thread.Sleep(1000)
             If current <> last Then last = current : since = Now
-            If current IsNot Nothing AndAlso (Now - since).TotalSeconds > 120 Then
+            If current IsNot Nothing AndAlso (Now - since).TotalSeconds > 300 Then
                 Console.WriteLine("FAIL " & current & ": timed out")
                 Console.WriteLine(passed & " passed, " & failed + 1 & " failed")
                 Environment.Exit(1)

@@ -8,5 +8,7 @@ out=tests/bin/Debug/net48
 rm -rf "$out/data" "$out/pristine"
 sh stubs/install.sh "$out"
 cd "$out"
-export MONO_IOMAP=all USER32_WINDOWS="$PWD/windows"
+export MONO_IOMAP=all USER32_WINDOWS="$PWD/windows" HOME="$PWD/home"
+# No sound card here: Mono's sound player spins forever unless ALSA's default device opens.
+mkdir -p "$HOME" && echo 'pcm.!default { type null }' > "$HOME/.asoundrc"
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono Tests.exe "$@" 2>stderr.log
