@@ -14,19 +14,20 @@ Partial Public Class Form1
         moder_path = app_path & "data\LINKDATA_BNS.IDX"
         tietu_path2 = app_path & "data\LINKDATA_JNS.lnk"
         tietu_path3 = app_path & "data\LINKDATA_TNS.lnk"
-        tietu_n = Slot_table("tietu_n")
-        tietu_big = Slot_table("tietu_big")
-        moxing = Slot_table("moxing")
-        tietu_j_n = Slot_table("tietu_j_n")
-        tietu_j_n2 = Slot_table("tietu_j_n2")
-        tietu_j_n3 = Slot_table("tietu_j_n3")
-        tietu_j_n4 = Slot_table("tietu_j_n4")
-        tietu_j_n5 = Slot_table("tietu_j_n5")
-        tietu_j_n6 = Slot_table("tietu_j_n6")
-        tietu_j_n7 = Slot_table("tietu_j_n7")
-        tietu_j_n8 = Slot_table("tietu_j_n8")
-        tietu_j_n9 = Slot_table("tietu_j_n9")
-        tietu_j_n10 = Slot_table("tietu_j_n10")
+        Dim tables = Slot_tables()
+        tietu_n = tables("tietu_n")
+        tietu_big = tables("tietu_big")
+        moxing = tables("moxing")
+        tietu_j_n = tables("tietu_j_n")
+        tietu_j_n2 = tables("tietu_j_n2")
+        tietu_j_n3 = tables("tietu_j_n3")
+        tietu_j_n4 = tables("tietu_j_n4")
+        tietu_j_n5 = tables("tietu_j_n5")
+        tietu_j_n6 = tables("tietu_j_n6")
+        tietu_j_n7 = tables("tietu_j_n7")
+        tietu_j_n8 = tables("tietu_j_n8")
+        tietu_j_n9 = tables("tietu_j_n9")
+        tietu_j_n10 = tables("tietu_j_n10")
         Dim i As Integer
         ' Motion k is IDX entry 333 + k, 32 bytes each from 0x29A0.
         For i = 0 To (FileLen(moder_path) - NOC("29A0")) \ 32 - 1
