@@ -39,7 +39,7 @@ Public Class MotionTests
         Check(Cell(f, 0) = Hex((140 + 8000) And 255) And f.DataGridView1.Rows(0).HeaderCell.Value = "00001F40", "typed page 1")
         f.ListBox3.SelectedIndex = 1
         f.ToolStripButton4.PerformClick()
-        Check(Cell(f, 499) <> "" And Cell(f, 501) = "", "cells past the size are empty")
+        Check(Cell(f, 499) <> "" And Cell(f, 500) = "", "cells from the size on are empty")
     End Sub
 
     <Fact> Public Shared Sub Edited_cell_on_a_later_page_is_saved_at_its_offset()
@@ -70,6 +70,8 @@ Public Class MotionTests
         Answer(act)
         f.ToolStripButton7.PerformClick()
         Check(Bytes(Game("BNS"), mov_start, 8500).All(Function(b) b = &H55), "act written at the motion's start")
+        f.ToolStripButton4.PerformClick()
+        Check(Cell(f, 499) = "55" And Cell(f, 500) = "", "last page shows the act's last byte")
     End Sub
 
     <Fact> Public Shared Sub Sound_switches_play_and_the_editor_goes_on()

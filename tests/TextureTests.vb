@@ -42,6 +42,8 @@ Public Class TextureTests
         image = Preview(f, 4, 2)
         Check(image.Width = 32 And image.Height = 64, "sub-texture 2 is 32 wide, 64 high")
         Near(image.GetPixel(10, 10), 148, 160, 211)
+        f.ComboBox8.SelectedItem = "2D贴图(日)"
+        Check(f.ComboBox7.Items.Count = 0, "a 2D kind leaves no sub-textures")
     End Sub
 
     <Fact> Public Shared Sub Drag_moves_the_preview_with_the_pointer()

@@ -103,12 +103,12 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' A 3D row lists its sub-textures, 0 to the slot's byte 16, in ComboBox7.
+    ''' A 3D row lists its sub-textures, 0 to the slot's byte 16, in ComboBox7; any other choice leaves it empty.
     ''' </summary>
     Private Sub ListBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox2.SelectedIndexChanged
+        ComboBox7.Items.Clear()
         If ComboBox8.Text = "3D贴图" And ListBox2.SelectedIndex >= 0 Then
             File_read(tietu_n(ListBox2.SelectedIndex), 16, tietu_path)
-            ComboBox7.Items.Clear()
             For k As Integer = 0 To hex_j(16)
                 ComboBox7.Items.Add(k)
             Next

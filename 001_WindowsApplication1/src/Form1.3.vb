@@ -23,6 +23,7 @@ Partial Public Class Form1
     ''' zero, so an item's position equals its number.
     ''' </summary>
     Private Sub ComboBox8_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox8.SelectedIndexChanged
+        ComboBox7.Items.Clear() ' the list is cleared below, and Mono raises no ListBox2 event for that
         Select Case ComboBox8.Text
             Case "3D贴图"
                 ListBox2.Items.Clear()

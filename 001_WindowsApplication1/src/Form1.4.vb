@@ -299,9 +299,9 @@ Partial Public Class Form1
         Dim u As Integer
         u = Val(ToolStripTextBox1.Text) * 8000
         For p = 0 To 8000 - 1
-            ' Cells whose absolute index p+u is greater than the size in Label60 are shown empty
-            ' instead of reading hex_j.
-            If p + u <= Val(Label60.Text) Then DataGridView1.Rows(p \ 16).Cells(p Mod 16).Value = (Hex(hex_j(p + u))).PadLeft(2, "0") Else DataGridView1.Rows(p \ 16).Cells(p Mod 16).Value = ""
+            ' The grid shows exactly Label60's size of bytes: cells whose absolute index p+u is at
+            ' or past that size are shown empty instead of reading hex_j.
+            If p + u < Val(Label60.Text) Then DataGridView1.Rows(p \ 16).Cells(p Mod 16).Value = (Hex(hex_j(p + u))).PadLeft(2, "0") Else DataGridView1.Rows(p \ 16).Cells(p Mod 16).Value = ""
         Next
         For p = 0 To 500 - 1
             ' Each row header value is the hex offset of its first byte, padded to 8 digits: on
