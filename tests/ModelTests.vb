@@ -44,4 +44,12 @@ Public Class ModelTests
         Import(f, 9, "third")
         Check(Bytes(Game("BNS"), moxing(9), first.Length).SequenceEqual(first), "row 9 holds row 6's model")
     End Sub
+
+    <Fact> Public Shared Sub Import_and_export_with_no_row_say_so_and_report_no_success()
+        Dim f = Editor()
+        Export(f, 4, "hero")
+        Import(f, -1, "hero")
+        Check(Not Messages.Last().StartsWith("导入完成!"), "import: no success message")
+        Check(Export(f, -1, "none") Is Nothing And Not Messages.Last().StartsWith("导出完成!"), "export: no files, no success message")
+    End Sub
 End Class

@@ -22,7 +22,7 @@ Public Class PatchTests
         f.TextBox47.Text = Work & "p.ORCem"
         f.TextBox48.Text = Work & "p.ORCM"
         For Each box In {f.TextBox49, f.TextBox50, f.TextBox51, f.TextBox52, f.TextBox53, f.TextBox54, f.TextBox55}
-            box.Text = Picture(box.Name & ".png", "#" & Hex(&H102030 * box.Name.Last().ToString()), "32x32")
+            box.Text = Picture(box.Name & ".png", "#" & Hex(&H102030 * box.Name.Last().ToString()).PadLeft(6, "0"), "32x32")
         Next
         f.TextBox56.Text = "说明 readme"
         f.ComboBox9.SelectedIndex = 3
@@ -71,6 +71,16 @@ Public Class PatchTests
         Dim start2 = Int(exe, stub.Length + 24), big2 = Int(exe, stub.Length + 28)
         Check(big2 = 299 And exe(stub.Length + start2 + 8) = 44 And exe(stub.Length + start2 + 9) = 1, "payload 2 is the joined model")
         Check(Int(exe, stub.Length + 12) = start0 + big0 + 1, "payloads back to back")
+    End Sub
+
+    <Fact> Public Shared Sub Build_with_no_motion_chosen_says_so_and_writes_no_patch()
+        Dim f = Editor()
+        Build(f)
+        f.ComboBox9.SelectedIndex = -1
+        File.Delete(Work & "p.exe")
+        Answer(Work & "p.exe")
+        f.Button30.PerformClick()
+        Check(Not File.Exists(Work & "p.exe") And Messages.Count = 1, "a message and no patch")
     End Sub
 
     Private Shared Function Xdo(args As String) As String

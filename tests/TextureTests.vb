@@ -77,15 +77,21 @@ Public Class TextureTests
 
     <Fact> Public Shared Sub Import_3D_lands_as_DXT5_at_the_chosen_sub_texture()
         Dim f = Editor()
-        Dim red = Picture("red.png", "red", "32x32")
         Preview(f, 4, 1)
-        Answer(red)
-        f.Button17.PerformClick()
-        ' Row 4 has byte 16 = 2: sub-texture 1 is at 0x18 + 8 + 12 + e(1) = slot + 4156.
-        Check(Bytes(Game("BNS"), tietu_n(4) + 4156, 1024).SequenceEqual(Dxt(red, "dxt5")), "DXT5 at sub-texture 1")
-        f.ComboBox7.SelectedIndex = 0
-        f.ComboBox7.SelectedIndex = 1
-        Near(CType(f.PictureBox2.Image, Bitmap).GetPixel(5, 5), 255, 0, 0)
+        ' The second time the work folder has a space in its path and the picture's name is upper case.
+        For Each name In {"red.png", "BLUE.PNG"}
+            Dim colour = Picture(name, name.Remove(name.Length - 4), "32x32")
+            Answer(colour)
+            f.Button17.PerformClick()
+            ' Row 4 has byte 16 = 2: sub-texture 1 is at 0x18 + 8 + 12 + e(1) = slot + 4156.
+            Check(Bytes(Game("BNS"), tietu_n(4) + 4156, 1024).SequenceEqual(Dxt(colour, "dxt5")), "DXT5 of " & name & " at sub-texture 1")
+            f.ComboBox7.SelectedIndex = 0
+            f.ComboBox7.SelectedIndex = 1
+            Near(CType(f.PictureBox2.Image, Bitmap).GetPixel(5, 5), If(name = "red.png", 255, 0), 0, If(name = "red.png", 0, 255))
+            sys_path = Dir & "game folder\"
+            Directory.CreateDirectory(Dir & "game folder/Angel_tem")
+            File.Copy(Dir & "d3dref91.dll", Dir & "game folder/Angel_tem/d3dref91.dll", True)
+        Next
     End Sub
 
     <Fact> Public Shared Sub Import_3D_into_a_slot_with_byte_16_of_1_goes_to_slot_plus_44()
@@ -125,5 +131,20 @@ Public Class TextureTests
         Answer(Nothing)
         f.Button17.PerformClick()
         Check(File.ReadAllBytes(Game("BNS")).SequenceEqual(bns), "BNS unchanged")
+    End Sub
+
+    <Fact> Public Shared Sub Import_with_no_row_or_an_unreadable_picture_says_so_and_writes_nothing()
+        Dim f = Editor()
+        Dim jns = File.ReadAllBytes(Game("JNS"))
+        f.ComboBox8.SelectedItem = "2D贴图(日)"
+        Answer(Picture("green.jpg", "lime", "32x32"))
+        f.Button17.PerformClick()
+        Check(Messages.Count = 1, "no row: a message")
+        f.ListBox2.SelectedIndex = 3
+        File.WriteAllText(Dir & "work/broken.png", "")
+        Answer(Dir & "work/broken.png")
+        f.Button17.PerformClick()
+        Check(Messages.Count = 2, "unreadable picture: a message")
+        Check(File.ReadAllBytes(Game("JNS")).SequenceEqual(jns), "JNS unchanged")
     End Sub
 End Class

@@ -11,7 +11,7 @@ Partial Public Class Form1
         PictureBox2.Image.Dispose()
         IO.File.Delete(sys_path & "Angel_tem\tem.jpg")
 
-        PictureBox2.Image = Image.FromFile("")
+        PictureBox2.Image = Nothing
         Dim tietu_file_n As Long, tietu_file_n_b As Long
         ' The ListBox2 selection indexes the parallel arrays tietu_n and tietu_big. File_read is
         ' then given the tietu_n value and the tietu_big value plus 17.
@@ -96,7 +96,7 @@ Partial Public Class Form1
         Call File_Write2(0, tietu_len + 128, sys_path & "Angel_tem\tem.dds")
         ' Passing True makes Shell wait for the converter to exit, so tem.jpg exists before the
         ' next line loads it.
-        Shell(sys_path & "Angel_tem\d3dref91.dll -ft jpg -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\tem.dds", AppWinStyle.Hide, True)
+        Shell("""" & sys_path & "Angel_tem\d3dref91.dll"" -ft jpg -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\tem.dds""", AppWinStyle.Hide, True)
         PictureBox2.Image = New Bitmap(Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(sys_path & "Angel_tem\tem.jpg"))))
 
 

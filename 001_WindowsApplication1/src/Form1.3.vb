@@ -214,9 +214,8 @@ Partial Public Class Form1
     ''' then copied to the chosen path.
     ''' </summary>
     Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
-        ' With On Error Resume Next, a failing convert, delete or copy is skipped silently, so a
-        ' failed save shows no message.
-        On Error Resume Next
+        ' A failing convert, delete or copy ends the save at that step and shows the error.
+        On Error GoTo failed
 
         SaveFileDialog1.Filter = "位图(*.BMP)|*.bmp|JPG(*.jpg)|*.jpg|PNG(*.png)|*.png"
         If (SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK) Then
@@ -224,29 +223,32 @@ Partial Public Class Form1
             ' Takes the last three characters of the chosen name. For "a.jpeg" that is "peg",
             ' which matches no case, so nothing is converted or written, yet the sound below still
             ' plays.
-            Select Case Mid(SaveFileDialog1.FileName, Len(SaveFileDialog1.FileName) - 2, 3)
+            Select Case LCase(Mid(SaveFileDialog1.FileName, Len(SaveFileDialog1.FileName) - 2, 3))
                 Case "jpg"
                     ' Wait is True, so this call blocks until the converter exits and the copy
                     ' below finds tem.jpg already written.
-                    Shell(sys_path + "d3dref91.dll -ft jpg -o " + sys_path + "Angel_tem\ " + sys_path + "Angel_tem\tem.dds", AppWinStyle.Hide, True)
+                    Shell("""" + sys_path + "d3dref91.dll"" -ft jpg -o """ + sys_path + "Angel_tem"" """ + sys_path + "Angel_tem\tem.dds""", AppWinStyle.Hide, True)
                     ' File.Copy without overwrite throws when the target exists, so any file at
                     ' op_path, such as one the dialog offered to replace, is deleted first.
                     IO.File.Delete(op_path)
                     IO.File.Copy(sys_path + "Angel_tem\tem.jpg", op_path)
                 Case "bmp"
-                    Shell(sys_path + "d3dref91.dll -ft BMP -o " + sys_path + "Angel_tem\ " + sys_path + "Angel_tem\tem.dds", AppWinStyle.Hide, True)
+                    Shell("""" + sys_path + "d3dref91.dll"" -ft BMP -o """ + sys_path + "Angel_tem"" """ + sys_path + "Angel_tem\tem.dds""", AppWinStyle.Hide, True)
                     IO.File.Delete(op_path)
                     IO.File.Copy(sys_path + "Angel_tem\tem.bmp", op_path)
                 Case "png"
-                    Shell(sys_path + "d3dref91.dll -ft png -o " + sys_path + "Angel_tem\ " + sys_path + "Angel_tem\tem.dds", AppWinStyle.Hide, True)
+                    Shell("""" + sys_path + "d3dref91.dll"" -ft png -o """ + sys_path + "Angel_tem"" """ + sys_path + "Angel_tem\tem.dds""", AppWinStyle.Hide, True)
                     IO.File.Delete(op_path)
                     IO.File.Copy(sys_path + "Angel_tem\tem.png", op_path)
             End Select
-            ' Plays app_path\sound\click.wav asynchronously, whether or not the save worked.
+            ' Plays app_path\sound\click.wav asynchronously once the save has worked.
             Dim snd As New System.Media.SoundPlayer
             snd.SoundLocation = app_path + "sound\click.wav"
             snd.Play()
         End If
+        Exit Sub
+failed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
@@ -293,9 +295,9 @@ Partial Public Class Form1
     ''' messages, then copies their 0.ORCem and 0.ORCM output to the chosen path.
     ''' </summary>
     Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
-        ' Every failing statement is skipped, and execution goes on with whatever hex_j and the
-        ' shared fields already hold.
-        On Error Resume Next
+        ' The first failing statement, such as no row selected or a target pair that already
+        ' exists, ends the export there and shows the error.
+        On Error GoTo failed
         Dim bnsnf As Long
         Dim sound_nf As Integer = 1
         ' Called with 16 for the header read; the lines below use hex_j indices 0 to 11 from it.
@@ -331,7 +333,7 @@ Partial Public Class Form1
                 File_Write2(0, 15, app_path + "LINKDATA_BNS.IDX")
 
                 '==========第一部分松绑OROCHIIE。EXE=======
-                Shell(app_path + "OROCHIIE.exe")
+                Shell("""" + app_path + "OROCHIIE.exe""")
                 ' Polls with no delay until FindWindow returns a top-level window whose title
                 ' equals this program's own executable path.
                 Do Until bnsnf <> 0
@@ -364,7 +366,7 @@ Partial Public Class Form1
                     bnsnf = FindWindow(vbNullString, Application.ExecutablePath)
                 Loop
                 '=====第一部分完.第二部分容易。ORC.EXE====================
-                Shell(app_path + "ORC.exe")
+                Shell("""" + app_path + "ORC.exe""")
                 ' Repeats the same reset, wait and keystroke sequence for the second tool.
                 bnsnf = 0
                 Do Until bnsnf <> 0
@@ -388,8 +390,8 @@ Partial Public Class Form1
                     bnsnf = FindWindow(vbNullString, Application.ExecutablePath)
                 Loop
                 PostMessage(bnsnf, &H10, 0, 0)
-                ' File.Copy without overwrite fails if the target exists; the error is skipped and
-                ' the success message is still shown.
+                ' File.Copy without overwrite fails if the target exists; the error is then shown
+                ' instead of the success message.
                 IO.File.Copy(app_path + "0.ORCem", op_path + ".ORCem")
                 IO.File.Copy(app_path + "0.ORCM", op_path + ".ORCM")
                 MsgBox("导出完成!转换核心程序为ToolSmith(SampleDev,李明)制作，本程序只提供自动应答。", MsgBoxStyle.Information)
@@ -401,6 +403,8 @@ Partial Public Class Form1
             ' Shown when the header signature does not match.
             MsgBox("您选择的模型没有找到,请选择其他项导出.")
         End If
-
+        Exit Sub
+failed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 End Class

@@ -46,9 +46,9 @@ Partial Public Class Form1
     ''' converted bytes into the archive at the slot chosen in ListBox2.
     ''' </summary>
     Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button20.Click
-        ' With On Error Resume Next, any failing step, such as a missing companion .ORCM file, is
-        ' skipped and the remaining steps still run.
-        On Error Resume Next
+        ' Any failing step, such as a missing companion .ORCM file or no row selected, ends the
+        ' import there and shows the error instead of the success message.
+        On Error GoTo failed
         Dim hwnd, i, num As Integer
         hwnd = 0
         num = 1
@@ -66,7 +66,7 @@ Partial Public Class Form1
             ' six characters (".ORCem") are cut off and ".ORCM" is added, so "D:\m\hero.ORCem"
             ' becomes "D:\m\hero.ORCM".
             File.Copy(Mid(op_path, 1, Len(op_path) - 6) & ".ORCM", app_path & "0.ORCM", True)
-            Shell(app_path & "orc.exe")
+            Shell("""" & app_path & "orc.exe""")
             ' This loop has no pause or limit, so the UI thread keeps polling FindWindow until a
             ' window with that title appears.
             While hwnd = 0
@@ -106,6 +106,9 @@ Partial Public Class Form1
             x.SoundLocation = app_path & "sound\click.wav"
             x.Play()
         End If
+        Exit Sub
+failed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
     Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -165,20 +168,20 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Draws the row headers of the hex grid itself; e.Handled = True stops the default drawing, so
-    ''' whatever value a header cell holds, it shows RowIndex+1 in hex (row 15 shows "10").
+    ''' Draws the row headers of the hex grid itself; e.Handled = True stops the default drawing. A
+    ''' header shows its value, the page offset of its row, or before any is set RowIndex+1 in hex.
     ''' </summary>
     Private Sub DataGridView1_CellPainting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles DataGridView1.CellPainting
 
         '首先判断列序号小于0行序号大于等于0的单元格，也就是行标题的所有单元格
         If e.ColumnIndex < 0 And e.RowIndex >= 0 Then
-            e.Paint(e.ClipBounds, DataGridViewPaintParts.All)  '先画背景，获取原来的效果
+            e.Paint(e.ClipBounds, DataGridViewPaintParts.All And Not DataGridViewPaintParts.ContentForeground)  '先画背景，获取原来的效果
 
             Dim indexRct As Rectangle = e.CellBounds  '获取该单元格的大小
             ' Shrinking by 2 pixels on every side keeps the right-aligned text off the header
             ' border.
             indexRct.Inflate(-2, -2)  '矩形边缘向内缩2
-            TextRenderer.DrawText(e.Graphics, Hex(e.RowIndex + 1).ToString(), e.CellStyle.Font, indexRct, e.CellStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            TextRenderer.DrawText(e.Graphics, If(e.Value, Hex(e.RowIndex + 1)).ToString(), e.CellStyle.Font, indexRct, e.CellStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
             e.Handled = True
         End If
     End Sub

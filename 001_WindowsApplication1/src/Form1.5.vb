@@ -10,10 +10,9 @@ Partial Public Class Form1
     ''' File_read2, assignment and File_Write calls matters.
     ''' </summary>
     Private Sub Button30_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button30.Click
-        ' Any failing step is skipped and the build carries on. A missing image, a failed
-        ' conversion or a bad combo index never stops the method, and the click sound still plays
-        ' at the end.
-        On Error Resume Next
+        ' Any failing step, such as a missing image, an empty box, a failed conversion or a combo
+        ' with no choice, ends the build there and shows the error; no sound plays.
+        On Error GoTo failed
         SaveFileDialog1.Filter = "执行文件(*.exe)|*.exe"
         SaveFileDialog1.FileName = ""
         ' bb is the loop counter, aaaa2 is the payload upper bound, aaaa holds the four locator
@@ -29,10 +28,11 @@ Partial Public Class Form1
             ' 51 to 2d6, 52 to 2d71, 53 to 2d72, 54 to 2d73, 55 to 2d74. An empty box leaves
             ' whatever that slot already holds in Angel_tem.
             If TextBox46.Text <> "" Then
-                ' The last three characters pick the case, and the match is case-sensitive.
-                ' "a.png" is copied, but "a.PNG" or "a.jpeg" match no case, so nothing is copied
+                ' The last three characters, in lower case, pick the case: "a.png" and "a.PNG"
+                ' are copied, but "a.jpeg" matches no case, so nothing is copied
                 ' for that slot.
-                Select Case Microsoft.VisualBasic.Mid(TextBox46.Text, Len(TextBox46.Text) - 2, 3)
+                ' Case Else then deletes the slot's old .dds, so that no stale one is packed.
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox46.Text, Len(TextBox46.Text) - 2, 3))
                     Case "bmp"
                         ' The old .dds is deleted along with the old source, so a stale conversion
                         ' from an earlier run is not packed if the new conversion produces
@@ -48,12 +48,14 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\3d.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\3d.dds")
                         System.IO.File.Copy(TextBox46.Text, sys_path & "Angel_tem\3d.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\3d.dds")
                 End Select
             End If
 
             ' Same staging pattern as the 3d slot, under the name 2d.
             If TextBox49.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox49.Text, Len(TextBox49.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox49.Text, Len(TextBox49.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d.dds")
@@ -66,13 +68,15 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d.dds")
                         System.IO.File.Copy(TextBox49.Text, sys_path & "Angel_tem\2d.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d.dds")
                 End Select
             End If
 
 
             ' Staged as 2d5. This is the one slot later converted with dxt1 rather than dxt5.
             If TextBox50.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox50.Text, Len(TextBox50.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox50.Text, Len(TextBox50.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d5.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d5.dds")
@@ -85,13 +89,15 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d5.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d5.dds")
                         System.IO.File.Copy(TextBox50.Text, sys_path & "Angel_tem\2d5.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d5.dds")
                 End Select
             End If
 
 
             ' Staged as 2d6.
             If TextBox51.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox51.Text, Len(TextBox51.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox51.Text, Len(TextBox51.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d6.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d6.dds")
@@ -104,13 +110,15 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d6.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d6.dds")
                         System.IO.File.Copy(TextBox51.Text, sys_path & "Angel_tem\2d6.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d6.dds")
                 End Select
             End If
 
             ' Staged as 2d71. Slots 2d71 to 2d74 later receive four consecutive entries of
             ' tietu_j_n7.
             If TextBox52.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox52.Text, Len(TextBox52.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox52.Text, Len(TextBox52.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d71.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d71.dds")
@@ -123,13 +131,15 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d71.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d71.dds")
                         System.IO.File.Copy(TextBox52.Text, sys_path & "Angel_tem\2d71.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d71.dds")
                 End Select
             End If
 
 
             ' Staged as 2d72.
             If TextBox53.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox53.Text, Len(TextBox53.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox53.Text, Len(TextBox53.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d72.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d72.dds")
@@ -142,12 +152,14 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d72.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d72.dds")
                         System.IO.File.Copy(TextBox53.Text, sys_path & "Angel_tem\2d72.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d72.dds")
                 End Select
             End If
 
             ' Staged as 2d73.
             If TextBox54.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox54.Text, Len(TextBox54.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox54.Text, Len(TextBox54.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d73.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d73.dds")
@@ -160,12 +172,14 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d73.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d73.dds")
                         System.IO.File.Copy(TextBox54.Text, sys_path & "Angel_tem\2d73.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d73.dds")
                 End Select
             End If
 
             ' Staged as 2d74, the last of the eight image slots.
             If TextBox55.Text <> "" Then
-                Select Case Microsoft.VisualBasic.Mid(TextBox55.Text, Len(TextBox55.Text) - 2, 3)
+                Select Case LCase(Microsoft.VisualBasic.Mid(TextBox55.Text, Len(TextBox55.Text) - 2, 3))
                     Case "bmp"
                         System.IO.File.Delete(sys_path & "Angel_tem\2d74.bmp")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d74.dds")
@@ -178,6 +192,8 @@ Partial Public Class Form1
                         System.IO.File.Delete(sys_path & "Angel_tem\2d74.png")
                         System.IO.File.Delete(sys_path & "Angel_tem\2d74.dds")
                         System.IO.File.Copy(TextBox55.Text, sys_path & "Angel_tem\2d74.png")
+                    Case Else
+                        System.IO.File.Delete(sys_path & "Angel_tem\2d74.dds")
                 End Select
             End If
 
@@ -185,81 +201,81 @@ Partial Public Class Form1
             ' True. Each conversion therefore finishes before the next one starts and before its
             ' .dds is read. The -o argument puts the output in Angel_tem, and the later reads
             ' expect it under the same base name with a .dds extension.
-            Select Case Microsoft.VisualBasic.Mid(TextBox46.Text, Len(TextBox46.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox46.Text, Len(TextBox46.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\3d.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\3d.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\3d.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\3d.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\3d.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\3d.png""", AppWinStyle.Hide, True)
             End Select
 
             ' The extension is taken again from the text box, so the branch converts the file that
             ' was just staged under that extension.
-            Select Case Microsoft.VisualBasic.Mid(TextBox49.Text, Len(TextBox49.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox49.Text, Len(TextBox49.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d.png""", AppWinStyle.Hide, True)
             End Select
 
 
             ' DXT1 and DXT5 are block-compressed DDS formats, and only this slot asks for DXT1.
-            Select Case Microsoft.VisualBasic.Mid(TextBox50.Text, Len(TextBox50.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox50.Text, Len(TextBox50.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d5.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d5.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d5.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d5.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d5.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d5.png""", AppWinStyle.Hide, True)
             End Select
 
             ' The remaining slots repeat the DXT5 conversion for their own staging names.
-            Select Case Microsoft.VisualBasic.Mid(TextBox51.Text, Len(TextBox51.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox51.Text, Len(TextBox51.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d6.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d6.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d6.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d6.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d6.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d6.png""", AppWinStyle.Hide, True)
             End Select
 
-            Select Case Microsoft.VisualBasic.Mid(TextBox52.Text, Len(TextBox52.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox52.Text, Len(TextBox52.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d71.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d71.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d71.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d71.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d71.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d71.png""", AppWinStyle.Hide, True)
             End Select
 
-            Select Case Microsoft.VisualBasic.Mid(TextBox53.Text, Len(TextBox53.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox53.Text, Len(TextBox53.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d72.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d72.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d72.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d72.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d72.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d72.png""", AppWinStyle.Hide, True)
             End Select
 
-            Select Case Microsoft.VisualBasic.Mid(TextBox54.Text, Len(TextBox54.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox54.Text, Len(TextBox54.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d73.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d73.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d73.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d73.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d73.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d73.png""", AppWinStyle.Hide, True)
             End Select
 
-            Select Case Microsoft.VisualBasic.Mid(TextBox55.Text, Len(TextBox55.Text) - 2, 3)
+            Select Case LCase(Microsoft.VisualBasic.Mid(TextBox55.Text, Len(TextBox55.Text) - 2, 3))
                 Case "bmp"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d74.bmp", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d74.bmp""", AppWinStyle.Hide, True)
                 Case "jpg"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d74.jpg", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d74.jpg""", AppWinStyle.Hide, True)
                 Case "png"
-                    Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\2d74.png", AppWinStyle.Hide, True)
+                    Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\2d74.png""", AppWinStyle.Hide, True)
             End Select
 
             ' The model converter runs only when both model boxes are filled. Otherwise
@@ -299,7 +315,7 @@ Partial Public Class Form1
                 System.IO.File.Copy(app_path & "0_new.ORCM", sys_path & "Angel_tem\0.ORCM", True)
             End If
             ' The action file is staged as 0.act. An empty TextBox45 makes the copy fail, and
-            ' 0.act from an earlier run is used instead.
+            ' that ends the build.
             System.IO.File.Copy(TextBox45.Text, sys_path & "Angel_tem\0.act", True)
             ' File_read2 leaves each file's bytes in the shared hex_j, which is captured right
             ' after each call. The order fixes the payload slots: 0 is the action file, 1 is 3d, 2
@@ -347,13 +363,16 @@ Partial Public Class Form1
             Next
             ' Reads 3 bytes from moder_path at a base offset plus 32 bytes per ComboBox9 entry.
             ' This gives each choice its own 32-byte record.
+            ' With no motion chosen, index -1 would read the record before motion 0, so that
+            ' raises the error that the other combos raise.
+            If ComboBox9.SelectedIndex < 0 Then Err.Raise(9)
             File_read(NOC("29A1") + ComboBox9.SelectedIndex * 32, 3, moder_path)
             ' The three bytes are joined as six hex digits with the first byte most significant.
             ' Bytes 01 02 03 give "010203", and the result is then scaled by NOC("800").
             wushuang_path_op(0) = NOC(Hex(hex_j(0)).PadLeft(2, "0"c) & Hex(hex_j(1)).PadLeft(2, "0"c) & Hex(hex_j(2)).PadLeft(2, "0"c)) * NOC("800")
             ' The op values for the texture slots come from tables indexed by the combo choices,
             ' each plus 44. The model slot, op(2), takes moxing without the offset. With nothing
-            ' selected, SelectedIndex is -1 and the lookup fails silently.
+            ' selected, SelectedIndex is -1 and the lookup fails, which ends the build.
             wushuang_path_op(1) = tietu_n(ComboBox10.SelectedIndex) + 44
             wushuang_path_op(2) = moxing(ComboBox10.SelectedIndex)
             wushuang_path_op(3) = tietu_j_n(ComboBox13.SelectedIndex) + 44
@@ -479,6 +498,9 @@ Partial Public Class Form1
             sp.Play()
 
         End If
+        Exit Sub
+failed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
 

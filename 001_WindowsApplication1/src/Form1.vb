@@ -56,10 +56,9 @@ Partial Public Class Form1
     ''' declared here and are shared with File_read2, File_read and File_Write.
     ''' </summary>
     Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
-        ' Any runtime error, such as a failed copy, a missing DDS or a bad index, moves on to the
-        ' next statement, so the steps after it still run and the click sound still plays whether
-        ' or not the write happened.
-        On Error Resume Next
+        ' Any runtime error, such as a failed copy, a missing DDS or a bad index, ends the import
+        ' at that step and shows the error, so nothing stale is written and no sound plays.
+        On Error GoTo failed
 
         ' The filter only restricts what the dialog lists; a typed name with another ending still
         ' returns OK and then matches none of the extension branches below.
@@ -77,10 +76,13 @@ Partial Public Class Form1
             ' op_path is not declared in this method, so the picked path stays in that wider
             ' variable after the handler ends.
             op_path = OpenFileDialog1.FileName
+            ' The extension is put in lower case, so "a.PNG" takes the "png" branches; Windows
+            ' paths ignore case, so op_path still names the picked file.
+            op_path = Mid(op_path, 1, Len(op_path) - 3) & LCase(Mid(op_path, Len(op_path) - 2, 3))
             ' Mid with start Len - 2 and length 3 yields the last three characters: for
             ' "C:\img\a.png" (12 characters) it reads characters 10 to 12, giving "png". A name
-            ' such as "a.jpeg" yields "peg" and takes no branch, so no copy is made and no earlier
-            ' intermediate file is deleted.
+            ' such as "a.jpeg" yields "peg" and takes no branch, so no copy is made; Case Else
+            ' deletes intem.dds, so the load below fails instead of reading an earlier import's.
             Select Case Mid(op_path, Len(op_path) - 2, 3)
 
                 Case "bmp"
@@ -103,6 +105,8 @@ Partial Public Class Form1
                     File.Delete(sys_path & "Angel_tem\intem.png")
                     File.Delete(sys_path & "Angel_tem\intem.dds")
                     File.Copy(op_path, sys_path & "Angel_tem\intem.png")
+                Case Else
+                    File.Delete(sys_path & "Angel_tem\intem.dds")
             End Select
 
             ' ComboBox8.Text is compared with exact captions. Text matching none of them skips
@@ -122,11 +126,13 @@ Partial Public Class Form1
                             ' next step find a finished intem.dds. The -o argument names the
                             ' Angel_tem folder, so the code relies on the output landing there as
                             ' intem.dds.
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            ' Both paths are quoted, for a folder with a space, and the folder has
+                            ' no final backslash, which would escape its closing quote.
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     ' From here hex_j is treated as the bytes of intem.dds.
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
@@ -181,11 +187,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     ' Whichever of the three copies was converted, the result is loaded from the
                     ' single name intem.dds, which is why each extension branch removed that name
@@ -216,11 +222,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -245,11 +251,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -272,11 +278,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -302,11 +308,11 @@ Partial Public Class Form1
                             ' Kinds 5, 8 and 10, in both editions, pass dxt1 where every other
                             ' branch passes dxt5. DXT1 stores each 4x4 block in 8 bytes and DXT5
                             ' in 16, so the same image gives half as many data bytes to write.
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -329,11 +335,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -356,11 +362,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -384,11 +390,11 @@ Partial Public Class Form1
                         Case "bmp"
 
                             ' Like kind 5, this branch asks for dxt1.
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -411,11 +417,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -439,11 +445,11 @@ Partial Public Class Form1
                         Case "bmp"
 
                             ' Kind 10 also asks for dxt1.
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -471,11 +477,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -499,11 +505,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -527,11 +533,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -554,11 +560,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -582,11 +588,11 @@ Partial Public Class Form1
                         Case "bmp"
 
                             ' In the Chinese edition too, kind 5 passes dxt1.
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -609,11 +615,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -636,11 +642,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -664,11 +670,11 @@ Partial Public Class Form1
                         Case "bmp"
 
                             ' Chinese kind 8 asks for dxt1, matching its Japanese counterpart.
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -691,11 +697,11 @@ Partial Public Class Form1
 
                         Case "bmp"
 
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt5 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt5 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -719,11 +725,11 @@ Partial Public Class Form1
                         Case "bmp"
 
                             ' Chinese kind 10 asks for dxt1 as well.
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.bmp", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.bmp""", 0, True)
                         Case "jpg"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.jpg", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.jpg""", 0, True)
                         Case "png"
-                            Shell("d3dref91.dll -m 1 -f dxt1 -o " & sys_path & "Angel_tem\ " & sys_path & "Angel_tem\intem.png", 0, True)
+                            Shell("d3dref91.dll -m 1 -f dxt1 -o """ & sys_path & "Angel_tem"" """ & sys_path & "Angel_tem\intem.png""", 0, True)
                     End Select
                     File_read2(0, sys_path & "Angel_tem\intem.dds")
 
@@ -747,7 +753,7 @@ Partial Public Class Form1
 
             ' SoundPlayer.Play loads click.wav from app_path, a different base from sys_path, and
             ' plays it without blocking this handler. A missing or unreadable sound file raises an
-            ' error that Resume Next skips.
+            ' error that the handler below shows.
             Dim player As New System.Media.SoundPlayer
             player.SoundLocation = app_path + "sound\click.wav"
             player.Play()
@@ -755,7 +761,9 @@ Partial Public Class Form1
 
         End If
 
-
+        Exit Sub
+failed:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
 
