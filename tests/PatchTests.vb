@@ -32,6 +32,8 @@ Public Class PatchTests
         File.Delete(Work & "p.exe")
         Answer(Work & "p.exe")
         f.Button30.PerformClick()
+        ' Lets the editor take its closed dialog off the screen before a patch window opens over it.
+        For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
         Return File.ReadAllBytes(Work & "p.exe")
     End Function
 
@@ -112,12 +114,14 @@ Public Class PatchTests
         Using patch = Process.Start(info)
             Try
                 Dim button = Window("Patch")
+                Threading.Thread.Sleep(1000) ' the patch window settles before it is clicked
                 Check(File.ReadAllText(home & "Templates/tem.txt").StartsWith("说明 readme"), "readme extracted")
                 Xdo("mousemove --window " & button & " 0 0")
                 Dim at = Xdo("getmouselocation --shell").Split(ChrW(10)).Select(Function(l) Val(l.Split("="c)(1))).ToArray()
                 Dim scale = Val(Xdo("getwindowgeometry --shell " & button).Split(ChrW(10)).First(Function(l) l.StartsWith("WIDTH")).Substring(6)) / 114
                 Dim click = Sub(dx As Integer, dy As Integer) Xdo("mousemove " & CInt(at(0) + dx * scale) & " " & CInt(at(1) + dy * scale) & " click 1")
                 click(-167, -13)
+                Threading.Thread.Sleep(300)
                 Xdo("type --delay 10 " & game)
                 click(edition, 11)
                 click(50, 10)
