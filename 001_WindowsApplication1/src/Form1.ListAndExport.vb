@@ -299,7 +299,6 @@ failed:
         ' exists, ends the export there and shows the error.
         On Error GoTo failed
         Dim bnsnf As Long
-        Dim sound_nf As Integer = 1
         ' Called with 16 for the header read; the lines below use hex_j indices 0 to 11 from it.
         File_read(moxing(ListBox2.SelectedIndex), 16, tietu_path)
         ' Joins bytes 8 to 11, highest index first, as two-digit hex pairs and hands the string to

@@ -74,10 +74,10 @@ Partial Public Class Form1
             End While                                                                             '如果没有窗口就循环查询直到出现，然后返回窗口句柄
             ' Message &H100 is the Win32 key-down message, and four are posted in this fixed order
             ' to the window just found.
-            PostMessage(hwnd, &H100, 50, 0)
-            PostMessage(hwnd, &H100, 13, 0)
-            PostMessage(hwnd, &H100, 48, 0)
-            PostMessage(hwnd, &H100, 13, 0)
+            PostMessage(hwnd, WM_KEYDOWN, 50, 0)
+            PostMessage(hwnd, WM_KEYDOWN, 13, 0)
+            PostMessage(hwnd, WM_KEYDOWN, 48, 0)
+            PostMessage(hwnd, WM_KEYDOWN, 13, 0)
             hwnd = 0
             While hwnd = 0
                 hwnd = FindWindow(vbNullString, "完成!By ORCem_conv")

@@ -16,12 +16,12 @@ Partial Public Class Form1
         SaveFileDialog1.Filter = "执行文件(*.exe)|*.exe"
         SaveFileDialog1.FileName = ""
         ' bb is the loop counter, aaaa2 is the payload upper bound, aaaa holds the four locator
-        ' values, and aa holds a window handle. aa starts at zero, which makes the first wait loop
+        ' values, and hwnd holds a window handle. It starts at zero, which makes the first wait loop
         ' run.
         Dim bb As Integer
         Dim aaaa2 As Integer
         Dim aaaa() As Integer
-        Dim aa As Integer
+        Dim hwnd As Integer
         ' Nothing is staged, converted or written unless the user confirms a file name.
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
             ' Each image slot maps to a fixed staging name: TextBox46 to 3d, 49 to 2d, 50 to 2d5,
@@ -282,36 +282,33 @@ Partial Public Class Form1
             ' Angel_tem\0.ORCM is packed as it was left by an earlier run. The converter reads its
             ' inputs under fixed names in app_path, so each new run overwrites them.
             If TextBox47.Text <> "" And TextBox48.Text <> "" Then
-                Dim aaax, aaaa3 As String
-                aaax = TextBox47.Text
-                aaaa3 = TextBox48.Text
                 System.IO.File.Delete(app_path & "0.ORCem")
                 System.IO.File.Delete(app_path & "0.ORCM")
-                System.IO.File.Copy(aaax, app_path & "0.ORCem", True)
-                System.IO.File.Copy(aaaa3, app_path & "0.ORCM", True)
+                System.IO.File.Copy(TextBox47.Text, app_path & "0.ORCem", True)
+                System.IO.File.Copy(TextBox48.Text, app_path & "0.ORCM", True)
                 ' ORC.exe is started without waiting, and the loops below poll for its windows
                 ' instead.
                 Shell("ORC.exe", AppWinStyle.Hide)
                 ' The loop has no exit other than FindWindow returning a nonzero handle, so the
                 ' button hangs if that window never appears.
-                Do While aa = 0
-                    aa = FindWindow(vbNullString, Application.ExecutablePath)
+                Do While hwnd = 0
+                    hwnd = FindWindow(vbNullString, Application.ExecutablePath)
                 Loop
                 ' Posts a fixed sequence of four messages to the found window, which drives the
                 ' converter without user input.
-                PostMessage(aa, 256, 50, 0)
-                PostMessage(aa, 256, 13, 0)
-                PostMessage(aa, 256, 48, 0)
-                PostMessage(aa, 256, 13, 0)
-                ' aa is reset so the second wait loop runs until the completion window titled
+                PostMessage(hwnd, WM_KEYDOWN, 50, 0)
+                PostMessage(hwnd, WM_KEYDOWN, 13, 0)
+                PostMessage(hwnd, WM_KEYDOWN, 48, 0)
+                PostMessage(hwnd, WM_KEYDOWN, 13, 0)
+                ' hwnd is reset so the second wait loop runs until the completion window titled
                 ' "完成!By ORCem_conv" exists.
-                aa = 0
-                Do While aa = 0
-                    aa = FindWindow(vbNullString, "完成!By ORCem_conv")
+                hwnd = 0
+                Do While hwnd = 0
+                    hwnd = FindWindow(vbNullString, "完成!By ORCem_conv")
                 Loop
                 ' Closes the completion window. The converter's output, 0_new.ORCM, is then taken
                 ' as the staged model.
-                PostMessage(aa, 16, 0, 0)
+                PostMessage(hwnd, 16, 0, 0)
                 System.IO.File.Copy(app_path & "0_new.ORCM", sys_path & "Angel_tem\0.ORCM", True)
             End If
             ' The action file is staged as 0.act. An empty TextBox45 makes the copy fail, and
