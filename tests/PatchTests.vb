@@ -32,8 +32,6 @@ Public Class PatchTests
         File.Delete(Work & "p.exe")
         Answer(Work & "p.exe")
         f.Button30.PerformClick()
-        ' Lets the editor take its closed dialog off the screen before a patch window opens over it.
-        For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
         Return File.ReadAllBytes(Work & "p.exe")
     End Function
 
@@ -107,6 +105,8 @@ Public Class PatchTests
     ''' button dx from the Patch button in design units) and installs.
     ''' </summary>
     Private Shared Sub Install(game As String, edition As Integer)
+        ' Lets the editor take its closed dialog off the screen before a patch window opens over it.
+        For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
         Dim home = Work & "home/"
         Directory.CreateDirectory(home & "Templates")
         Dim info As New ProcessStartInfo("mono", Work & "p.exe") With {.UseShellExecute = False}
